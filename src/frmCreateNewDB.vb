@@ -120,7 +120,7 @@ Friend Class frmCreateNewDB
         Me.cmbData_FILEGROWTH.SelectedIndex = 2
         Me.cmbLOG_SIZE.SelectedIndex = 1
         Me.cmbLOG_FILEGROWTH.SelectedIndex = 0
-        txtDataFolder.Text = gSqlserver.get_DataFolder("master")
+        txtDataFolder.Text = gSqlserver.DataFolder("master")
         ' The log folder starts out as the data folder of master.
         txtLogFolder.Text = txtDataFolder.Text
     End Sub

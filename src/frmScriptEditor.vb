@@ -45,12 +45,13 @@ Friend Class frmScriptEditor
 	End Sub
 	
 	''' <summary>
-	''' The whole text is passed as one call to AdoExecuteLong. The success box appears only when it
+	''' The whole text is passed as one call to AdoExecuteLong, its lines joined with CRLF (a Mono
+	''' TextBox ends typed lines with LF alone), so that GO lines separate the batches. The success box appears only when it
 	''' returns True. Any exception is shown as a message, so the form stays open.
 	''' </summary>
 	Private Sub cmdRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRun.Click
         Try
-            If gSqlserver.AdoExecuteLong(txtScript.Text) = True Then
+            If gSqlserver.AdoExecuteLong(Join(txtScript.Lines, vbCrLf)) = True Then
                 MessageBox.Show("Script erfolgreich ausgeführt.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
@@ -89,7 +90,7 @@ Friend Class frmScriptEditor
 	''' out; change both together. Example: a form 506 wide with a frame 473 wide stores 495, and
 	''' Resize later gives the frame Width - 33.
 	''' </summary>
-	Private Sub Form_Load()
+	Private Sub Form_Load() Handles MyBase.Load
 		FrameMarginRight = Me.Width * 15 - Frame.Width * 15
 		FrameMarginHeight = Me.Height * 15 - Frame.Height * 15
 		TextMarginRight = Me.Width * 15 - txtScript.Width * 15
