@@ -129,7 +129,6 @@ Partial Class frmCreateNewDB
         '
         Me.btnOK.AllowDrop = True
         Me.btnOK.BackColor = System.Drawing.SystemColors.Control
-        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.ForeColor = System.Drawing.SystemColors.ControlText
         Me.btnOK.Location = New System.Drawing.Point(16, 384)
         Me.btnOK.Name = "btnOK"

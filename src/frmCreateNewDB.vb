@@ -23,8 +23,8 @@ Friend Class frmCreateNewDB
 
         sData = ""
         sLog = ""
-        ' btnOK has DialogResult OK, so the form closes after this handler returns unless
-        ' mbCancelClose is set. Every early exit must set it.
+        ' btnOK_Closes, run after this handler, sets DialogResult OK, so the form closes then
+        ' unless mbCancelClose is set. Every early exit must set it.
         If Not IsNumeric(txtDatafileSize.Text) Then
             Me.mbCancelClose = True
             Exit Sub
@@ -73,6 +73,14 @@ Friend Class frmCreateNewDB
             Me.mbCancelClose = True
         End If
 	End Sub
+
+    ''' <summary>
+    ''' Declared after btnOK_Click, so it runs after it. OK sets DialogResult only here: Mono raises
+    ''' FormClosing as soon as DialogResult is set, which must come after mbCancelClose is decided.
+    ''' </summary>
+    Private Sub btnOK_Closes(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.DialogResult = DialogResult.OK
+    End Sub
 
     Private Sub btnSelectDatafileFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelectDatafileFolder.Click
 
