@@ -297,7 +297,8 @@ Friend Class TdsSession
         _w.Write(CByte(&H81))
         _w.Write(CUShort(lnColumns))
         For i As Integer = 0 To lnColumns - 1
-            laKinds(i) = KindOf(laDeclared(i), laRows.Select(Function(row) row(i)), laScales(i))
+            Dim lnColumn As Integer = i
+            laKinds(i) = KindOf(laDeclared(i), laRows.Select(Function(row) row(lnColumn)), laScales(i))
             _w.Write(0UI)
             _w.Write(CUShort(1))
             Select Case laKinds(i)
