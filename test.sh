@@ -1,0 +1,14 @@
+#!/bin/bash
+# Builds the program, its tests and the SQL Server stand-in, starts the stand-in on loopback with a
+# new data folder, and runs all tests under Xvfb.
+set -e
+cd "$(dirname "$0")"
+dotnet build stubs/SqlServerStandIn -c Release -nologo -v q
+port=${STANDIN_PORT:-14331}
+data=$(mktemp -d)
+export STANDIN_SERVER="127.0.0.1,$port" STANDIN_SA_PASSWORD="Test#$RANDOM$RANDOM"
+dotnet stubs/SqlServerStandIn/bin/Release/net10.0/SqlServerStandIn.dll "$port" "$data" "$STANDIN_SA_PASSWORD" &
+standin=$!
+trap 'kill $standin; rm -rf "$data"' EXIT
+until (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; do kill -0 $standin; sleep 0.2; done
+xvfb-run -a dotnet test tests "$@"
