@@ -1,7 +1,7 @@
 #!/bin/bash
 # Builds the program, its tests and the SQL Server stand-in, starts the stand-in on loopback with a
 # new data folder, and runs all tests under Xvfb.
-set -e
+set -eo pipefail
 cd "$(dirname "$0")"
 dotnet build stubs/SqlServerStandIn -c Release -nologo -v q
 port=${STANDIN_PORT:-14331}
@@ -11,4 +11,7 @@ dotnet stubs/SqlServerStandIn/bin/Release/net10.0/SqlServerStandIn.dll "$port" "
 standin=$!
 trap 'kill $standin; rm -rf "$data"' EXIT
 until (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; do kill -0 $standin; sleep 0.2; done
-xvfb-run -a dotnet test tests "$@"
+rc=0
+xvfb-run -a dotnet test tests "$@" | tee "$data/test.log" || rc=$?
+sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\).*/tests: \2 passed, \1 failed/p' "$data/test.log"
+exit $rc

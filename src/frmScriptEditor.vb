@@ -46,8 +46,9 @@ Friend Class frmScriptEditor
 	
 	''' <summary>
 	''' The whole text is passed as one call to AdoExecuteLong, its lines joined with CRLF (a Mono
-	''' TextBox ends typed lines with LF alone), so that GO lines separate the batches. The success box appears only when it
-	''' returns True. Any exception is shown as a message, so the form stays open.
+	''' TextBox ends typed lines with LF alone), so that GO lines separate the batches. The success
+	''' box appears only when it returns True. Any exception is shown as a message, so the form stays
+	''' open.
 	''' </summary>
 	Private Sub cmdRun_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRun.Click
         Try

@@ -61,6 +61,21 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub ScriptWindowKeepsItsButtonsOnTheFormWhenResized()
+        Dim loEditor As frmScriptEditor = Global.auditDB_MsSql.My.Forms.frmScriptEditor
+        Dim laBefore As Integer() = Nothing
+        Answer(Sub() loEditor.ShowDialog(),
+               Sub(f)
+                   laBefore = {loEditor.ClientSize.Width - loEditor.cmdCancel.Right, loEditor.ClientSize.Height - loEditor.cmdRun.Bottom}
+                   loEditor.Size = New Drawing.Size(loEditor.Width + 120, loEditor.Height + 80)
+                   Assert.Equal(laBefore, {loEditor.ClientSize.Width - loEditor.cmdCancel.Right, loEditor.ClientSize.Height - loEditor.cmdRun.Bottom})
+                   Assert.Equal(loEditor.cmdRun.Top, loEditor.cmdCancel.Top)
+                   loEditor.cmdCancel.PerformClick()
+               End Sub)
+        Assert.NotNull(laBefore)
+    End Sub
+
+    <Fact>
     Public Sub ScriptWindowRunsTypedBatchesInTurn()
         LoginSa()
         Dim loEditor As frmScriptEditor = Global.auditDB_MsSql.My.Forms.frmScriptEditor

@@ -28,20 +28,27 @@ Public Class LoginTests
         Assert.Contains("IntegratedSecurity = 0", lsIni)
         Assert.DoesNotContain(SaPassword, lsIni)
 
-        ' As on a new start: the dialog shows the saved values, and Abbrechen changes nothing.
+        ' A failed login changes the current user but not the INI: the dialog shows the current
+        ' values, and as on a new start (IniLoaded False) those of the INI; Abbrechen changes nothing.
+        Answer(Sub() gSqlserver.Login(Server, "master", False, "jemand", "x"))
+        Assert.Equal({Server, "master", "jemand", "False", ""}, DialogFields(loMain))
         gSqlserver.IniLoaded = False
-        Global.auditDB_MsSql.My.Forms.frmLogin = Nothing
+        Assert.Equal({Server, "master", "sa", "False", ""}, DialogFields(loMain))
+        Assert.True(gSqlserver.IniLoaded)
+        Assert.Equal("jemand", gSqlserver.UserID)
+    End Sub
+
+    Private Shared Function DialogFields(ByVal poMain As frmMain) As String()
         Dim laFields As String() = Nothing
-        Answer(Sub() loMain.btnLogin.PerformClick(),
+        Answer(Sub() poMain.btnLogin.PerformClick(),
                Sub(f)
                    With CType(f, frmLogin)
-                       laFields = { .txtDataSource.Text, .txtInitialCatalog.Text, .txtUserID.Text, CStr(.chkIntegratedSecurity.Checked)}
+                       laFields = { .txtDataSource.Text, .txtInitialCatalog.Text, .txtUserID.Text, CStr(.chkIntegratedSecurity.Checked), .txtPassword.Text}
                        .btnCancel.PerformClick()
                    End With
                End Sub)
-        Assert.Equal({Server, "master", "sa", "False"}, laFields)
-        Assert.True(gSqlserver.IniLoaded)
-    End Sub
+        Return laFields
+    End Function
 
     <Fact>
     Public Sub WrongPasswordShowsTheErrorAndKeepsTheDialogOpen()

@@ -24,12 +24,13 @@ Public MustInherit Class UiTest
     ''' <summary>
     ''' Runs the job; each time a dialog is on top and waits, the next answer is posted to it. Message
     ''' boxes are closed and their texts returned; a dialog left without an answer is closed too, and
-    ''' its title returned.
+    ''' its title returned. An answer that throws closes its dialog, and the exception fails the test.
     ''' </summary>
     Protected Shared Function Answer(ByVal poJob As Action, ByVal ParamArray paAnswers() As Action(Of Form)) As List(Of String)
         Dim laShown As New List(Of String)
         Dim lnNext As Integer = 0
         Dim lbBusy As Boolean = False
+        Dim loFailure As Exception = Nothing
         Using loTimer As New Timer With {.Interval = 100}
             AddHandler loTimer.Tick,
                 Sub()
@@ -44,7 +45,12 @@ Public MustInherit Class UiTest
                         Dim loAnswer As Action(Of Form) = paAnswers(lnNext)
                         lnNext += 1
                         loTop.BeginInvoke(Sub()
-                                              loAnswer(loTop)
+                                              Try
+                                                  loAnswer(loTop)
+                                              Catch ex As Exception
+                                                  loFailure = ex
+                                                  loTop.Close()
+                                              End Try
                                               lbBusy = False
                                           End Sub)
                     ElseIf Not lbBusy Then
@@ -55,6 +61,8 @@ Public MustInherit Class UiTest
             loTimer.Start()
             poJob()
         End Using
+        ' An answer's failed assertion fails the test.
+        If loFailure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(loFailure).Throw()
         Return laShown
     End Function
 
