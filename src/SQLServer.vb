@@ -390,7 +390,9 @@ Public Class SQLServer
                         If Not String.IsNullOrWhiteSpace(Replace(lsPart, vbCrLf, "")) Then
                             Debug.Print(lsPart)
                             .CommandText = lsPart
-                            Debug.Print(.ExecuteNonQuery() & " records affected.")
+                            ' Outside Debug.Print, which a Release build leaves out with its argument.
+                            Dim lnRecords As Integer = .ExecuteNonQuery()
+                            Debug.Print(lnRecords & " records affected.")
                         End If
                     Next
                 End With
