@@ -12,6 +12,6 @@ standin=$!
 trap 'kill $standin; rm -rf "$data"' EXIT
 until (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; do kill -0 $standin; sleep 0.2; done
 rc=0
-xvfb-run -a dotnet test tests "$@" | tee "$data/test.log" || rc=$?
+xvfb-run -a dotnet test tests -c Release "$@" | tee "$data/test.log" || rc=$?
 sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\).*/tests: \2 passed, \1 failed/p' "$data/test.log"
 exit $rc

@@ -12,7 +12,7 @@ Public Class ScriptTemplateTests
         Assert.True(gSqlserver.createServerLogin())
         Assert.True(gSqlserver.createServerLogin())
         ' The script puts in the password that createServerLogin gives it.
-        gSqlserver.Login(Server, "master", False, "dorvitec_audituser", "<PASSWORD>")
+        Assert.Empty(Answer(Sub() gSqlserver.Login(Server, "master", False, "dorvitec_audituser", "<PASSWORD>")))
         Assert.True(gSqlserver.LoggedIn)
     End Sub
 

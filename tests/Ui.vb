@@ -13,7 +13,7 @@ Public MustInherit Class UiTest
     Protected Shared ReadOnly SaPassword As String = Environment.GetEnvironmentVariable("STANDIN_SA_PASSWORD")
 
     Protected Shared Sub LoginSa(Optional ByVal psCatalog As String = "master")
-        gSqlserver.Login(Server, psCatalog, False, "sa", SaPassword)
+        Assert.Empty(Answer(Sub() gSqlserver.Login(Server, psCatalog, False, "sa", SaPassword)))
         Assert.True(gSqlserver.LoggedIn)
     End Sub
 
