@@ -125,8 +125,9 @@ Friend Class ServerCatalog
         Return loResult.ToString()
     End Function
 
+    ''' <summary>Without pooling, so that a closed session's handle, with master attached, is not handed to the next one.</summary>
     Private Shared Function ConnectionString(ByVal psFile As String) As String
-        Return New SqliteConnectionStringBuilder With {.DataSource = psFile}.ToString()
+        Return New SqliteConnectionStringBuilder With {.DataSource = psFile, .Pooling = False}.ToString()
     End Function
 
     ''' <summary>Runs SQL with name/value pairs as parameters and returns the first value, or Nothing.</summary>
