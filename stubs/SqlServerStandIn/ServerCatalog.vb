@@ -1,8 +1,8 @@
 ''' <summary>
-''' The stand-in's stored state and its T-SQL handling. master.mdf in the data folder keeps the
-''' catalog (sysdatabases: each database with its data and log file) and the logins (syslogins);
-''' every other database is one SQLite file at its data file's path, with master attached so that
-''' sysdatabases can be read from any database, as on SQL Server.
+''' Part of the SQL Server stand-in (see Program.vb): its stored state and its T-SQL handling.
+''' master.mdf in the data folder keeps the catalog (sysdatabases: each database with its data and
+''' log file) and the logins (syslogins); every other database is one SQLite file at its data file's
+''' path, with master attached so that sysdatabases can be read from any database, as on SQL Server.
 ''' </summary>
 Friend Class ServerCatalog
     Private ReadOnly _dataFolder As String

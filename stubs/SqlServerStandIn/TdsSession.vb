@@ -1,8 +1,9 @@
 Imports System.Net.Sockets
 
 ''' <summary>
-''' One client connection: reads TDS messages (pre-login, LOGIN7, SQL batch, RPC, attention) and
-''' answers each with a token stream in packets of PacketSize bytes.
+''' Part of the SQL Server stand-in (see Program.vb). One client connection: reads TDS messages
+''' (pre-login, LOGIN7, SQL batch, RPC, attention) and answers each with a token stream in packets
+''' of PacketSize bytes.
 ''' </summary>
 Friend Class TdsSession
     Private Const PacketSize As Integer = 4096
