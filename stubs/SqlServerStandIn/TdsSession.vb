@@ -48,8 +48,7 @@ Friend Class TdsSession
                     Case &H3 : Rpc(laData)
                     Case &H6 : Done(&HFD, &H20, 0, 0)
                     Case Else
-                        ErrorToken(50000, 16, "The stand-in does not take TDS messages of type " & lnType & ".")
-                        Done(&HFD, &H2, 0, 0)
+                        ErrorDone(50000, 16, "The stand-in does not take TDS messages of type " & lnType & ".", &HFD)
                 End Select
                 SendReply()
                 If Not lbKeepOpen Then Exit Do
@@ -127,14 +126,12 @@ Friend Class TdsSession
         Dim lsDatabase As String = LoginField(paData, 68)
         If lsDatabase = "" Then lsDatabase = "master"
         If Not _catalog.CheckLogin(lsUser, Encoding.Unicode.GetString(laPassword)) Then
-            ErrorToken(18456, 14, "Login failed for user '" & lsUser & "'.")
-            Done(&HFD, &H2, 0, 0)
+            ErrorDone(18456, 14, "Login failed for user '" & lsUser & "'.", &HFD)
             Return False
         End If
         _db = _catalog.OpenDatabase(lsDatabase)
         If _db Is Nothing Then
-            ErrorToken(4060, 11, "Cannot open database """ & lsDatabase & """ requested by the login. The login failed.")
-            Done(&HFD, &H2, 0, 0)
+            ErrorDone(4060, 11, "Cannot open database """ & lsDatabase & """ requested by the login. The login failed.", &HFD)
             Return False
         End If
         Token(&HE3, Sub(w)
@@ -195,18 +192,18 @@ Friend Class TdsSession
                 laValues.Add(New SqliteParameter(lsName, If(ReadValue(r), DBNull.Value)))
             End While
         Catch ex As NotSupportedException
-            ErrorToken(50000, 16, ex.Message)
-            Done(&HFE, &H2, 0, 0)
+            ErrorDone(50000, 16, ex.Message, &HFE)
             Return
         End Try
         If Not lsProc.Equals("sp_executesql", StringComparison.OrdinalIgnoreCase) OrElse laValues.Count = 0 Then
-            ErrorToken(2812, 16, "Could not find stored procedure '" & lsProc & "'.")
-            Done(&HFE, &H2, 0, 0)
+            ErrorDone(2812, 16, "Could not find stored procedure '" & lsProc & "'.", &HFE)
             Return
         End If
         ' The first two parameters are the statement and the declaration of the others.
         Dim lbOk As Boolean = Execute(CStr(laValues(0).Value), laValues.Skip(2).ToList(), True)
-        Token(&H79, Nothing, BitConverter.GetBytes(0))
+        ' RETURNSTATUS 0.
+        _w.Write(CByte(&H79))
+        _w.Write(0)
         Done(&HFE, If(lbOk, 0, &H2), 0, 0)
     End Sub
 
@@ -270,8 +267,7 @@ Friend Class TdsSession
             Done(lnDone, 0, 0, 0)
             Return True
         Catch ex As Exception When TypeOf ex Is SqliteException OrElse TypeOf ex Is ServerError OrElse TypeOf ex Is IOException
-            ErrorToken(If(TypeOf ex Is ServerError, CType(ex, ServerError).Number, 50000), 16, ex.Message)
-            Done(lnDone, &H2, 0, 0)
+            ErrorDone(If(TypeOf ex Is ServerError, CType(ex, ServerError).Number, 50000), 16, ex.Message, lnDone)
             Return False
         End Try
     End Function
@@ -376,7 +372,8 @@ Friend Class TdsSession
         _w.Write(pnRows)
     End Sub
 
-    Private Sub ErrorToken(ByVal pnNumber As Integer, ByVal pnClass As Byte, ByVal psMessage As String)
+    ''' <summary>An ERROR token, then the DONE token pnDone with the error bit.</summary>
+    Private Sub ErrorDone(ByVal pnNumber As Integer, ByVal pnClass As Byte, ByVal psMessage As String, ByVal pnDone As Byte)
         Token(&HAA, Sub(w)
                         w.Write(pnNumber)
                         w.Write({CByte(1), pnClass})
@@ -386,15 +383,12 @@ Friend Class TdsSession
                         BVarChar(w, "")
                         w.Write(1)
                     End Sub)
+        Done(pnDone, &H2, 0, 0)
     End Sub
 
-    ''' <summary>Writes a token with a USHORT length, its body written by poBody or given as paBody (then without length).</summary>
-    Private Sub Token(ByVal pnToken As Byte, ByVal poBody As Action(Of BinaryWriter), Optional ByVal paBody As Byte() = Nothing)
+    ''' <summary>Writes a token with a USHORT length and the body that poBody writes.</summary>
+    Private Sub Token(ByVal pnToken As Byte, ByVal poBody As Action(Of BinaryWriter))
         _w.Write(pnToken)
-        If paBody IsNot Nothing Then
-            _w.Write(paBody)
-            Return
-        End If
         Dim loBody As New MemoryStream()
         poBody(New BinaryWriter(loBody, Encoding.Unicode))
         _w.Write(CUShort(loBody.Length))
