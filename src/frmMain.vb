@@ -25,6 +25,7 @@ Friend Class frmMain
     Private Sub cmdCreateNewDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateNewDatabase.Click
         ' Eine neue SqlServer DB anlegen
         frmCreateNewDB.ShowDialog()
+        frmMain_Activated(Me, EventArgs.Empty)
     End Sub
 
     Private Sub cmdCreateSpAuditTrail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCreateSpAuditTrail.Click
@@ -42,6 +43,7 @@ Friend Class frmMain
         ' nun aktivieren wir die Buttons für weitere Arbeiten
         ' nur wenn ein Server gelogged wurde
         frmLogin.ShowDialog()
+        frmMain_Activated(Me, EventArgs.Empty)
         ' Only buttons at the top level and one GroupBox level deep follow the login state.
         For Each ctl As Control In Me.Controls
             If TypeOf ctl Is Button Then
@@ -84,8 +86,8 @@ Friend Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Runs again each time the form regains focus, so the status refreshes after the login dialog
-    ''' closes.
+    ''' Runs each time the form regains focus. Under Mono, closing a modal dialog does not activate
+    ''' the owner again, so btnLogin_Click and cmdCreateNewDatabase_Click call it after their dialogs.
     ''' </summary>
     Private Sub frmMain_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         txtInfo.Text = gSqlserver.Statustext

@@ -23,6 +23,9 @@ Public Class LoginTests
         Assert.True(loMain.cmdCreateNewDatabase.Enabled)
         Assert.Matches("^" & Text.RegularExpressions.Regex.Escape(Server) & " \| Version: \d+\.\d+\.\d+", gSqlserver.Statustext)
         Assert.Equal("sa | Datenbank: master", gSqlserver.VersionSqlServer)
+        ' The main window's status lines follow as soon as the dialog has closed.
+        Assert.Equal(gSqlserver.Statustext, loMain.txtInfo.Text)
+        Assert.Equal(gSqlserver.VersionSqlServer, loMain.txtSQLServerVersion.Text)
         Dim lsIni As String = File.ReadAllText(gIniFile)
         Assert.Contains("Datasource = " & Server, lsIni)
         Assert.Contains("IntegratedSecurity = 0", lsIni)
