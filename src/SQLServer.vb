@@ -187,9 +187,9 @@ Public Class SQLServer
 
         Dim lbResult As Boolean = False
         Try
-            ' A blank folder leaves the file name empty.
-            Dim lsDatafileName As String = If(String.IsNullOrWhiteSpace(psDatafileFolder), "", Path.Combine(psDatafileFolder, psCatalogname & "_Data.mdf"))
-            Dim lsLogfileName As String = If(String.IsNullOrWhiteSpace(psLogfileFolder), "", Path.Combine(psLogfileFolder, psCatalogname & "_Log.ldf"))
+            ' A blank folder stands for the server's default, the folder of master.
+            Dim lsDatafileName As String = Path.Combine(If(String.IsNullOrWhiteSpace(psDatafileFolder), DataFolder(), psDatafileFolder), psCatalogname & "_Data.mdf")
+            Dim lsLogfileName As String = Path.Combine(If(String.IsNullOrWhiteSpace(psLogfileFolder), DataFolder(), psLogfileFolder), psCatalogname & "_Log.ldf")
 
             Cursor.Current = Cursors.WaitCursor
             Dim loSQLServerConnection As SqlConnection = openDatabaseConnection("master")

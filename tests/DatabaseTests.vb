@@ -46,6 +46,17 @@ Public Class DatabaseTests
         laShown = OkThenCancel("Kasse", Sub(d) Return, lbStillOpen)
         Assert.StartsWith("Database 'Kasse' already exists.", Assert.Single(laShown))
         Assert.True(lbStillOpen)
+
+        ' "(Standard)" puts both files in the folder of master.
+        laShown = Answer(Sub() loDialog.ShowDialog(),
+                         Sub(f)
+                             loDialog.txtCatalogname.Text = "Standard"
+                             loDialog.txtDataFolder.Text = "(Standard)"
+                             loDialog.txtLogFolder.Text = "(Standard)"
+                             loDialog.btnOK.PerformClick()
+                         End Sub)
+        Assert.Equal({"Datenbank 'Standard' wurde erfolgreich erstellt."}, laShown)
+        Assert.Equal(gSqlserver.DataFolder("master"), gSqlserver.DataFolder("Standard"))
     End Sub
 
     <Fact>

@@ -75,12 +75,12 @@ Friend Class ServerCatalog
         poCmd.CommandText = Regex.Replace(lsSql, "\b(big|small|tiny)?int\s+IDENTITY\s*(\(\s*\d+\s*,\s*\d+\s*\))?", "INTEGER", RegexOptions.IgnoreCase)
     End Sub
 
-    ''' <summary>Creates the data file at its FILENAME, the log file beside it, and the catalog entry; an empty FILENAME means the data folder.</summary>
+    ''' <summary>Creates the data and log file at their FILENAMEs, in the data folder where none is given, and the catalog entry; an empty FILENAME is refused, as on SQL Server.</summary>
     Private Sub CreateDatabase(ByVal psName As String, ByVal poFiles As MatchCollection)
         Dim laFiles(1) As String
         For i As Integer = 0 To 1
-            laFiles(i) = If(i < poFiles.Count, poFiles(i).Groups("file").Value.Replace("''", "'"), "")
-            If laFiles(i) = "" Then laFiles(i) = Path.Combine(_dataFolder, psName & If(i = 0, ".mdf", "_log.ldf"))
+            laFiles(i) = If(i < poFiles.Count, poFiles(i).Groups("file").Value.Replace("''", "'"), Path.Combine(_dataFolder, psName & If(i = 0, ".mdf", "_log.ldf")))
+            If laFiles(i) = "" Then Throw New ServerError(5105, "A file activation error occurred. The physical file name '' may be incorrect.")
         Next
         SyncLock _master
             If Execute(_master, "SELECT name FROM sysdatabases WHERE name = @name", "@name", psName) IsNot Nothing Then
