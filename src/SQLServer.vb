@@ -316,12 +316,10 @@ Public Class SQLServer
     End Enum
 
     Public Function checkVersionDB() As checkVersionDBResult
-        Dim lnMajorDB As Double = VersionDB
-        Dim lsDecSeperator As String = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-        ' The decimal separator comes from the current culture, so the implicit conversion of this
-        ' text to Double reads it correctly: version 2.5 becomes "2,5" in a German culture and
-        ' parses to 2.5.
-        Dim lsMajorProgram As Double = My.Application.Info.Version.Major.ToString & lsDecSeperator & My.Application.Info.Version.Minor.ToString
+        Dim lnMajorDB As Decimal = VersionDB
+        ' The minor version counts in hundredths, as setVersion writes it, so 2.9 is 2.09 and comes
+        ' before 2.10.
+        Dim lsMajorProgram As Decimal = My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D
         ' VersionDB returns 0 when dbinfo has no row, so any value not above 0 counts as not
         ' found.
         If lnMajorDB > 0 Then
@@ -348,9 +346,10 @@ Public Class SQLServer
     End Property
 
     Public Function setVersion() As Boolean
-        ' The version is written with "." because it is a T-SQL numeric literal, whatever the
-        ' local culture. vbNewLine plus GO matches the separator that AdoExecuteLong splits on.
-        Dim lsSQL As String = "Update dbinfo set version = " & My.Application.Info.Version.Major.ToString & "." & My.Application.Info.Version.Minor.ToString & vbNewLine & "GO" & vbNewLine
+        ' The version is major plus minor hundredths (2.9 is 2.09), written with "." because it is a
+        ' T-SQL numeric literal, whatever the local culture. vbNewLine plus GO matches the separator
+        ' that AdoExecuteLong splits on.
+        Dim lsSQL As String = "Update dbinfo set version = " & (My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D).ToString(CultureInfo.InvariantCulture) & vbNewLine & "GO" & vbNewLine
         Return AdoExecuteLong(lsSQL)
     End Function
 
