@@ -114,8 +114,12 @@ Public Class SQLServer
         Get
             If LoggedIn Then
                 ' xp_msver returns one row per property; column index 3 holds the character value
-                ' of ProductVersion.
-                Return DataSource & " | Version: " & executeSqlCommand(New SqlCommand("EXEC xp_msver 'ProductVersion'")).Tables(0).Rows(0)(3).ToString
+                ' of ProductVersion. A failed query shows its error in place of the version.
+                Try
+                    Return DataSource & " | Version: " & executeSqlCommand(New SqlCommand("EXEC xp_msver 'ProductVersion'")).Tables(0).Rows(0)(3).ToString
+                Catch ex As Exception
+                    Return DataSource & " | " & ex.Message
+                End Try
             Else
                 Return "-"
             End If
@@ -153,26 +157,29 @@ Public Class SQLServer
 
     Public ReadOnly Property VersionDB(Optional ByVal psCatalogname As String = "dorvitecAuditDB") As String
         Get
-            ' Only the first row of dbinfo is read.
-            Dim lrResult = SqlSelectCommand("select version from dbinfo", openDatabaseConnection(psCatalogname))
-            While lrResult.Read()
-                Return lrResult.Item(0)
-            End While
+            ' Only the first row of dbinfo is read; the reader and its connection are closed on return.
+            Using loSqlConn As SqlConnection = openDatabaseConnection(psCatalogname), lrResult As SqlDataReader = SqlSelectCommand("select version from dbinfo", loSqlConn)
+                While lrResult.Read()
+                    Return lrResult.Item(0)
+                End While
+            End Using
             Return 0
         End Get
     End Property
 
     Public ReadOnly Property DataFolder(Optional ByVal psCatalogname As String = "master") As String
         Get
-            Dim loSqlConn As SqlConnection = openDatabaseConnection(psCatalogname)
-            ' Returns the folder of the primary data file of the named database, or "" if
-            ' sysdatabases has no such name.
-            Dim loSqlCmd As New SqlCommand("select filename from sysdatabases where name = @name", openDatabaseConnection(psCatalogname))
-            loSqlCmd.Parameters.AddWithValue("@name", If(psCatalogname, ""))
-            Dim loDataReader As SqlDataReader = loSqlCmd.ExecuteReader()
-            While loDataReader.Read()
-                Return Path.GetDirectoryName(loDataReader.Item(0))
-            End While
+            Using loSqlConn As SqlConnection = openDatabaseConnection(psCatalogname)
+                ' Returns the folder of the primary data file of the named database, or "" if
+                ' sysdatabases has no such name.
+                Dim loSqlCmd As New SqlCommand("select filename from sysdatabases where name = @name", loSqlConn)
+                loSqlCmd.Parameters.AddWithValue("@name", If(psCatalogname, ""))
+                Using loDataReader As SqlDataReader = loSqlCmd.ExecuteReader()
+                    While loDataReader.Read()
+                        Return Path.GetDirectoryName(loDataReader.Item(0))
+                    End While
+                End Using
+            End Using
             Return ""
         End Get
     End Property
@@ -192,15 +199,16 @@ Public Class SQLServer
             Dim lsLogfileName As String = Path.Combine(If(String.IsNullOrWhiteSpace(psLogfileFolder), DataFolder(), psLogfileFolder), psCatalogname & "_Log.ldf")
 
             Cursor.Current = Cursors.WaitCursor
-            Dim loSQLServerConnection As SqlConnection = openDatabaseConnection("master")
-            If loSQLServerConnection IsNot Nothing Then
-                With New SqlCommand
-                    .Connection = loSQLServerConnection
-                    .CommandText = CreateDatabaseSql(psCatalogname, lsDatafileName, psDatafileSize, psDatafileGrowth, lsLogfileName, psLogfileSize, psLogfileGrowth)
-                    .CommandType = CommandType.Text
-                    .ExecuteNonQuery()
-                End With
-            End If
+            Using loSQLServerConnection As SqlConnection = openDatabaseConnection("master")
+                If loSQLServerConnection IsNot Nothing Then
+                    With New SqlCommand
+                        .Connection = loSQLServerConnection
+                        .CommandText = CreateDatabaseSql(psCatalogname, lsDatafileName, psDatafileSize, psDatafileGrowth, lsLogfileName, psLogfileSize, psLogfileGrowth)
+                        .CommandType = CommandType.Text
+                        .ExecuteNonQuery()
+                    End With
+                End If
+            End Using
             ' The current catalog is switched to the new database, and the INI is saved only if
             ' the login to it succeeds.
             If pbDoLogin Then
@@ -270,11 +278,11 @@ Public Class SQLServer
         Dim loSQLDataAdapter As New SqlDataAdapter(poSqlCmd)
         ' Timeout is in seconds.
         loSQLDataAdapter.SelectCommand.CommandTimeout = 300
-        ' On error the DataSet is returned without tables.
+        ' An error goes to the caller; the connection is closed either way.
         Try
             loSQLDataAdapter.Fill(loDataSet)
+        Finally
             poSqlCmd.Connection.Close()
-        Catch ex As Exception
         End Try
 
         Return loDataSet
@@ -336,11 +344,12 @@ Public Class SQLServer
 
     Public ReadOnly Property TablesExist(Optional ByVal psCatalogname As String = "dorvitecAuditDB") As Boolean
         Get
-            ' Counts user tables only.
-            Dim lrResult = SqlSelectCommand("select count(*) from sys.tables where Type = N'U'", openDatabaseConnection(psCatalogname))
-            While lrResult.Read()
-                Return lrResult.Item(0) > 0
-            End While
+            ' Counts user tables only; the reader and its connection are closed on return.
+            Using loSqlConn As SqlConnection = openDatabaseConnection(psCatalogname), lrResult As SqlDataReader = SqlSelectCommand("select count(*) from sys.tables where Type = N'U'", loSqlConn)
+                While lrResult.Read()
+                    Return lrResult.Item(0) > 0
+                End While
+            End Using
             Return False
         End Get
     End Property
@@ -367,7 +376,7 @@ Public Class SQLServer
 
 
         ' The connection uses the current Catalog. The result is True for any non-blank script; an
-        ' error in a batch throws to the caller, and later batches do not run.
+        ' error in a batch throws to the caller, later batches do not run, and the connection is closed.
         If Not String.IsNullOrWhiteSpace(psSQL) Then
             Dim loSqlConnection As SqlConnection = openDatabaseConnection()
             If loSqlConnection IsNot Nothing Then
@@ -377,26 +386,28 @@ Public Class SQLServer
                 }
 
 
-                With loSQLCommand
-                    Dim lsSqlString As String = psSQL & vbCrLf
-                    Cursor.Current = Cursors.WaitCursor
-                    ' GO is a batch separator for client tools, not T-SQL, so the script is split
-                    ' into batches and each one is sent separately. The match ignores case, and
-                    ' the CRLF appended above lets a final GO also act as a separator.
-                    Dim laParts = Split(lsSqlString, "GO" & vbCrLf, -1, CompareMethod.Text)
-                    For Each lsPart In laParts
-                        ' Parts that hold only line breaks are skipped.
-                        If Not String.IsNullOrWhiteSpace(Replace(lsPart, vbCrLf, "")) Then
-                            Debug.Print(lsPart)
-                            .CommandText = lsPart
-                            ' Outside Debug.Print, which a Release build leaves out with its argument.
-                            Dim lnRecords As Integer = .ExecuteNonQuery()
-                            Debug.Print(lnRecords & " records affected.")
-                        End If
-                    Next
-                End With
-
-                If loSqlConnection.State = ConnectionState.Open Then loSqlConnection.Close()
+                Try
+                    With loSQLCommand
+                        Dim lsSqlString As String = psSQL & vbCrLf
+                        Cursor.Current = Cursors.WaitCursor
+                        ' GO is a batch separator for client tools, not T-SQL, so the script is split
+                        ' into batches and each one is sent separately. The match ignores case, and
+                        ' the CRLF appended above lets a final GO also act as a separator.
+                        Dim laParts = Split(lsSqlString, "GO" & vbCrLf, -1, CompareMethod.Text)
+                        For Each lsPart In laParts
+                            ' Parts that hold only line breaks are skipped.
+                            If Not String.IsNullOrWhiteSpace(Replace(lsPart, vbCrLf, "")) Then
+                                Debug.Print(lsPart)
+                                .CommandText = lsPart
+                                ' Outside Debug.Print, which a Release build leaves out with its argument.
+                                Dim lnRecords As Integer = .ExecuteNonQuery()
+                                Debug.Print(lnRecords & " records affected.")
+                            End If
+                        Next
+                    End With
+                Finally
+                    If loSqlConnection.State = ConnectionState.Open Then loSqlConnection.Close()
+                End Try
                 llResult = True
             End If
             llResult = True
