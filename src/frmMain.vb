@@ -110,9 +110,9 @@ Friend Class frmMain
         'sicherstellen, daß jedes Programm nur einmal gestartet werden kann!
         Dim Processen() As Process
         Processen = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
-        ' The process list includes this process, so Processen(0) always exists. This window
-        ' closes when another process has the same name and Processen(0) is not this process.
-        If Processen.Length > 1 And Process.GetCurrentProcess.StartTime <> Processen(0).StartTime Then
+        ' The process list includes this process. This window closes when another process with
+        ' the same name started before it.
+        If Processen.Length > 1 And Array.Exists(Processen, Function(p) p.StartTime < Process.GetCurrentProcess.StartTime) Then
             MessageBox.Show("Das Programm darf nur einmal gestartet werden.", MsgBoxTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.Close()
         End If
