@@ -77,7 +77,7 @@ Public Class SQLServer
                 End If
                 'usercredentials are not allowed if integratedsecurity is specified
                 If _mbIntegratedSecurity Then
-                    .IntegratedSecurity = CBool("True")
+                    .IntegratedSecurity = True
                 Else
                     .UserID = _msUserID
                     .Password = _msPassword
@@ -324,18 +324,18 @@ Public Class SQLServer
     End Enum
 
     Public Function checkVersionDB() As checkVersionDBResult
-        Dim lnMajorDB As Decimal = VersionDB
+        Dim lnVersionDB As Decimal = VersionDB
         ' The minor version counts in hundredths, as setVersion writes it, so 2.9 is 2.09 and comes
         ' before 2.10.
-        Dim lsMajorProgram As Decimal = My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D
+        Dim lnVersionProgram As Decimal = My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D
         ' VersionDB returns 0 when dbinfo has no row, so any value not above 0 counts as not
         ' found.
-        If lnMajorDB > 0 Then
-            If lnMajorDB = lsMajorProgram Then
+        If lnVersionDB > 0 Then
+            If lnVersionDB = lnVersionProgram Then
                 Return checkVersionDBResult.VersionDBIsEqual
-            ElseIf lnMajorDB > lsMajorProgram Then
+            ElseIf lnVersionDB > lnVersionProgram Then
                 Return checkVersionDBResult.VersionDBIsGreater
-            ElseIf lnMajorDB < lsMajorProgram Then
+            ElseIf lnVersionDB < lnVersionProgram Then
                 Return checkVersionDBResult.VersionDBIsLess
             End If
         End If
@@ -408,7 +408,6 @@ Public Class SQLServer
                 Finally
                     If loSqlConnection.State = ConnectionState.Open Then loSqlConnection.Close()
                 End Try
-                llResult = True
             End If
             llResult = True
         End If
