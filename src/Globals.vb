@@ -7,7 +7,7 @@ Imports System.Reflection
 ''' resources.
 ''' </summary>
 Friend Module Globals
-    Private _SQlServer As SQLServer
+    Private _SqlServer As SQLServer
     ''' <summary>
     ''' Add reference assemblies in res dir, can't reference as our dll is not loaded yet and does not find ref. assembly!! 
     ''' so we need to read the internal resource stream and load the dll into the current domain
@@ -44,10 +44,10 @@ Friend Module Globals
     ''' </summary>
     Public ReadOnly Property gSqlserver As SQLServer
         Get
-            If _SQlServer Is Nothing Then
-                _SQlServer = New SQLServer
+            If _SqlServer Is Nothing Then
+                _SqlServer = New SQLServer
             End If
-            Return _SQlServer
+            Return _SqlServer
         End Get
     End Property
     Public ReadOnly Property gIniFile As String

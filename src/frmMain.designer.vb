@@ -43,7 +43,7 @@
         Me.Frame2 = New System.Windows.Forms.GroupBox()
         Me.txtInfo = New System.Windows.Forms.TextBox()
         Me.txtSQLServerVersion = New System.Windows.Forms.TextBox()
-        Me.lblAnmeldlung = New System.Windows.Forms.Label()
+        Me.lblAnmeldung = New System.Windows.Forms.Label()
         Me.lblSqlServer = New System.Windows.Forms.Label()
         Me.Frame5.SuspendLayout()
         Me.Frame2.SuspendLayout()
@@ -249,14 +249,14 @@
         Me.txtSQLServerVersion.TabIndex = 6
         Me.txtSQLServerVersion.TabStop = False
         '
-        'lblAnmeldlung
+        'lblAnmeldung
         '
-        Me.lblAnmeldlung.AutoSize = True
-        Me.lblAnmeldlung.Location = New System.Drawing.Point(21, 264)
-        Me.lblAnmeldlung.Name = "lblAnmeldlung"
-        Me.lblAnmeldlung.Size = New System.Drawing.Size(63, 13)
-        Me.lblAnmeldlung.TabIndex = 7
-        Me.lblAnmeldlung.Text = "Anmeldung:"
+        Me.lblAnmeldung.AutoSize = True
+        Me.lblAnmeldung.Location = New System.Drawing.Point(21, 264)
+        Me.lblAnmeldung.Name = "lblAnmeldung"
+        Me.lblAnmeldung.Size = New System.Drawing.Size(63, 13)
+        Me.lblAnmeldung.TabIndex = 7
+        Me.lblAnmeldung.Text = "Anmeldung:"
         '
         'lblSqlServer
         '
@@ -276,7 +276,7 @@
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(375, 340)
         Me.Controls.Add(Me.lblSqlServer)
-        Me.Controls.Add(Me.lblAnmeldlung)
+        Me.Controls.Add(Me.lblAnmeldung)
         Me.Controls.Add(Me.Frame5)
         Me.Controls.Add(Me.Frame2)
         Me.Controls.Add(Me.txtInfo)
@@ -297,7 +297,7 @@
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents lblAnmeldlung As System.Windows.Forms.Label
+    Friend WithEvents lblAnmeldung As System.Windows.Forms.Label
     Friend WithEvents lblSqlServer As System.Windows.Forms.Label
 #End Region
 End Class

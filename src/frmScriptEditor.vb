@@ -11,8 +11,8 @@ Friend Class frmScriptEditor
 	Private FrameMarginHeight As Integer
 	Private TextMarginRight As Integer
 	Private TextMarginHeight As Integer
-	Private ButtunMarginRight As Integer
-	Private ButtunMarginBottom As Integer
+	Private ButtonMarginRight As Integer
+	Private ButtonMarginBottom As Integer
 	Private isInitializingComponent As Boolean
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
@@ -96,8 +96,8 @@ Friend Class frmScriptEditor
 		FrameMarginHeight = Me.Height * 15 - Frame.Height * 15
 		TextMarginRight = Me.Width * 15 - txtScript.Width * 15
 		TextMarginHeight = Me.Height * 15 - txtScript.Height * 15
-		ButtunMarginRight = Me.Width * 15 - (cmdCancel.Left * 15)
-		ButtunMarginBottom = Me.Height * 15 - (cmdRun.Top * 15)
+		ButtonMarginRight = Me.Width * 15 - (cmdCancel.Left * 15)
+		ButtonMarginBottom = Me.Height * 15 - (cmdRun.Top * 15)
 	End Sub
 	''' <summary>
 	''' Resize also fires while InitializeComponent sets sizes, before any margins exist; the flag
@@ -115,11 +115,11 @@ Friend Class frmScriptEditor
             txtScript.Height = Me.Height - (TextMarginHeight / 15)
             ' Run, Open and Save keep their Left and only follow the bottom edge. Cancel also
             ' follows the right edge.
-            cmdRun.Top = Me.Height - (ButtunMarginBottom / 15)
-            cmdOpen.Top = Me.Height - (ButtunMarginBottom / 15)
-            cmdSave.Top = Me.Height - (ButtunMarginBottom / 15)
-            cmdCancel.Left = Me.Width - (ButtunMarginRight / 15)
-            cmdCancel.Top = Me.Height - (ButtunMarginBottom / 15)
+            cmdRun.Top = Me.Height - (ButtonMarginBottom / 15)
+            cmdOpen.Top = Me.Height - (ButtonMarginBottom / 15)
+            cmdSave.Top = Me.Height - (ButtonMarginBottom / 15)
+            cmdCancel.Left = Me.Width - (ButtonMarginRight / 15)
+            cmdCancel.Top = Me.Height - (ButtonMarginBottom / 15)
         Catch
         End Try
     End Sub
