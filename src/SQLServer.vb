@@ -323,11 +323,19 @@ Public Class SQLServer
         VersionDBNotFound = 4
     End Enum
 
+    ''' <summary>
+    ''' The program's version as dbinfo holds it: the minor version counts in hundredths, so 2.9 is
+    ''' 2.09 and comes before 2.10.
+    ''' </summary>
+    Private ReadOnly Property VersionProgram As Decimal
+        Get
+            Return My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D
+        End Get
+    End Property
+
     Public Function checkVersionDB() As checkVersionDBResult
         Dim lnVersionDB As Decimal = VersionDB
-        ' The minor version counts in hundredths, as setVersion writes it, so 2.9 is 2.09 and comes
-        ' before 2.10.
-        Dim lnVersionProgram As Decimal = My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D
+        Dim lnVersionProgram As Decimal = VersionProgram
         ' VersionDB returns 0 when dbinfo has no row, so any value not above 0 counts as not
         ' found.
         If lnVersionDB > 0 Then
@@ -355,10 +363,9 @@ Public Class SQLServer
     End Property
 
     Public Function setVersion() As Boolean
-        ' The version is major plus minor hundredths (2.9 is 2.09), written with "." because it is a
-        ' T-SQL numeric literal, whatever the local culture. vbNewLine plus GO matches the separator
-        ' that AdoExecuteLong splits on.
-        Dim lsSQL As String = "Update dbinfo set version = " & (My.Application.Info.Version.Major + My.Application.Info.Version.Minor / 100D).ToString(CultureInfo.InvariantCulture) & vbNewLine & "GO" & vbNewLine
+        ' The version is written with "." because it is a T-SQL numeric literal, whatever the local
+        ' culture. vbNewLine plus GO matches the separator that AdoExecuteLong splits on.
+        Dim lsSQL As String = "Update dbinfo set version = " & VersionProgram.ToString(CultureInfo.InvariantCulture) & vbNewLine & "GO" & vbNewLine
         Return AdoExecuteLong(lsSQL)
     End Function
 
