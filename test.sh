@@ -17,10 +17,9 @@ xvfb=$!
 trap 'kill $standin $xvfb; rm -rf "$data"' EXIT
 until (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null; do kill -0 $standin; sleep 0.2; done
 until [ -s "$data/display" ]; do kill -0 $xvfb || { cat "$data/xvfb.log"; exit 1; }; sleep 0.2; done
-for DISPLAY in :$(cat "$data/display") 127.0.0.1:$(cat "$data/display") none; do
-  [ $DISPLAY != none ] || { echo "No X client got through to Xvfb:"; cat "$data/xvfb.log"; exit 1; }
-  xdpyinfo -display $DISPLAY > /dev/null 2>> "$data/xvfb.log" && break
-done
+n=$(cat "$data/display")
+for DISPLAY in :$n 127.0.0.1:$n; do xdpyinfo -display $DISPLAY > /dev/null 2>> "$data/xvfb.log" && break; DISPLAY=; done
+[ -n "$DISPLAY" ] || { echo "No X client got through to Xvfb:"; cat "$data/xvfb.log"; exit 1; }
 export DISPLAY
 rc=0
 dotnet test tests -c Release "$@" | tee "$data/test.log" || rc=$?
